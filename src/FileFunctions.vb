@@ -27,7 +27,8 @@ Module FileFunctions
     End Function
 
     Friend Function GetDirectoryfromFilename(ByVal filename As String) As String
-        Return filename.Substring(0, filename.LastIndexOf("\"))
+        ' A file dialog under Mono names the chosen file with forward slashes.
+        Return filename.Substring(0, filename.LastIndexOfAny({"\"c, "/"c}))
     End Function
 
     Friend Function GetFileOrDirectoryNameFromPath(ByVal path As String) As String

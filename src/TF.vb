@@ -639,6 +639,7 @@ Public Class TF
                     ' A bad user file is replaced by the default file. This recursion stops
                     ' because a corrupt default takes the other branch instead of loading again.
                     LoadSetup(DefaultSetupFile)
+                    Exit Sub
                 Else
                     MessageBox.Show("Default Setup Corrupt. Restoring.")
                     Initialize()
