@@ -26,7 +26,7 @@ Public Class CalibrationForm
     ''' <summary>
     ''' Disables and disposes of the calibration timer
     ''' </summary>
-    Private Sub CalibrationForm_Close()
+    Private Sub CalibrationForm_Close() Handles Me.FormClosed
         CalibrateTimer.Enabled = False
         CalibrateTimer.Dispose()
     End Sub

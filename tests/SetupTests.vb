@@ -1,18 +1,18 @@
 Imports System.IO
 
 ''' <summary>
-''' The jobs that need no unit: start, setup files, pour-size and grid rules, About.
+''' The jobs of the form itself: start, setup files, pour-size and grid rules, Help.
 ''' </summary>
 <Collection("Program")>
 Public Class SetupTests
-    Private Shared ReadOnly Tab As String = vbTab
+    Private Const Tab As String = vbTab
 
     Private Shared Function SpoutLine(ByVal spout As Integer, ByVal cal As String, ByVal plu4 As String, ByVal price1 As String) As String
         Return String.Join(Tab, spout, cal, "0", "0", "0", plu4, price1, "0", "0", "0")
     End Function
 
     ''' <summary>A setup file as SaveSetup writes it, with the given values for spout 1 and PS1.</summary>
-    Private Shared Function SetupLines(ByVal cal1 As String, ByVal plu4 As String, ByVal price1 As String, ByVal ps1 As String, ByVal delay As String) As String()
+    Friend Shared Function SetupLines(ByVal cal1 As String, ByVal plu4 As String, ByVal price1 As String, ByVal ps1 As String, ByVal delay As String) As String()
         Dim lines As New List(Of String) From {SpoutLine(1, cal1, plu4, price1)}
         For spout = 2 To 7
             lines.Add(SpoutLine(spout, "1500", "0", "0"))
@@ -95,19 +95,26 @@ Public Class SetupTests
     End Sub
 
     <Fact>
-    Public Sub PourSizesTakeNumbersUpToFiveShownWithTwoDecimals()
-        Dim window As TF = OpenMainWindow(lookForUnit:=False)
+    Public Sub PourSizesTakeNumbersUpToFiveShownWithTwoDecimalsAndGoToTheUnit()
+        Dim window As TF = OpenMainWindow(lookForUnit:=True)
         For Each entry In {New With {.Text = "abc", .Message = "Invalid entry, numeric input only"},
                            New With {.Text = "5.01", .Message = "Invalid entry, maximum amount is 5.0oz"}}
-            Run(Sub() window.TB_PS2oz.Text = entry.Text)
-            Begin(Sub() window.ValidateChildren())
+            Run(Sub()
+                    window.TB_PS2oz.Focus()
+                    window.TB_PS2oz.Text = entry.Text
+                End Sub)
+            Begin(Sub() window.TB_PS3oz.Focus())
             Assert.Equal(entry.Message, Answer(DialogResult.OK))
             Finish()
         Next
 
-        Run(Sub() window.TB_PS2oz.Text = "5")
-        Run(Function() window.ValidateChildren())
-        Assert.Equal("5.00", Run(Function() window.TB_PS2oz.Text))
+        Run(Sub()
+                window.TB_PS2oz.Focus()
+                window.TB_PS2oz.Text = "4.5"
+                window.TB_PS3oz.Focus()
+                Assert.Equal("4.50", window.TB_PS2oz.Text)
+                Assert.Equal(4.5D, ReadPSfromUnit()(1))
+            End Sub)
     End Sub
 
     <Fact>
@@ -132,6 +139,13 @@ Public Class SetupTests
                 Assert.Equal("12", CStr(grid.Item("PLU_PS1", 0).Value))
                 Assert.Equal(2.75D, grid.Item("Retail_PS1", 0).Value)
             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub InstructionsOpenTheManualBesideTheProgram()
+        Dim window As TF = OpenMainWindow(lookForUnit:=False)
+        Assert.True(File.Exists(Path.Combine(Application.StartupPath, "Brineza-7 Manual.pdf")))
+        Run(Sub() window.InstructionsToolStripMenuItem.PerformClick())
     End Sub
 
     <Fact>

@@ -86,11 +86,12 @@ Friend Module Ui
     ''' <summary>Answers the next message box with the given button and returns its message.</summary>
     Friend Function Answer(ByVal button As DialogResult) As String
         Dim box As Form = Dialog()
-        Return Run(Function()
+        Answer = Run(Function()
                        Dim message = box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box)
                        box.DialogResult = button
                        Return CStr(message)
                    End Function)
+        WaitUntil(Function() Not box.Visible)
     End Function
 
     ''' <summary>Picks a file in the open or save dialog that opened.</summary>
@@ -100,6 +101,7 @@ Friend Module Ui
                 box.Controls.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = path
                 CType(box.AcceptButton, Button).PerformClick()
             End Sub)
+        WaitUntil(Function() Not box.Visible)
     End Sub
 
     ''' <summary>Opens a new main window as the program starts it, answering "Look for Brineza Unit?".</summary>
@@ -121,6 +123,32 @@ Friend Module Ui
         Begin(Sub() window.Show())
         Assert.Equal("Look for Brineza Unit?", Answer(If(lookForUnit, DialogResult.Yes, DialogResult.No)))
         Finish()
+    End Sub
+End Module
+
+''' <summary>
+''' The unit stand-in that tests/run started: pours are typed into its console through the pipe
+''' $UNIT_POURS, and stopping its process ($UNIT_PID) unplugs the unit.
+''' </summary>
+Friend Module Unit
+    Friend Sub Pour(ByVal spout As Integer, ByVal size As Integer)
+        Using console As New IO.StreamWriter(New IO.FileStream(Environment.GetEnvironmentVariable("UNIT_POURS"), IO.FileMode.Open, IO.FileAccess.Write))
+            console.WriteLine(spout & " " & size)
+        End Using
+        Thread.Sleep(300)
+    End Sub
+
+    Friend Sub Unplugged(ByVal work As Action)
+        Signal("STOP")
+        Try
+            work()
+        Finally
+            Signal("CONT")
+        End Try
+    End Sub
+
+    Private Sub Signal(ByVal name As String)
+        Process.Start("kill", "-" & name & " " & Environment.GetEnvironmentVariable("UNIT_PID")).WaitForExit()
     End Sub
 End Module
 
