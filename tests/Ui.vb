@@ -1,7 +1,6 @@
 Imports System.Runtime.ExceptionServices
 Imports System.Threading
 
-
 ''' <summary>
 ''' Runs the program's forms on one thread with a message loop, as the program does; the default
 ''' form instances of My.Forms belong to the thread that made them. Tests drive the forms from their
