@@ -1,9 +1,12 @@
 # Stand-in setup, not part of the program; sourced by ./start and tests/run.
-# Builds the preload library of ptyfix.c and a windows-1252 locale (the code page the program's
-# serial bytes need), makes a pseudo-terminal pair whose program end is /dev/ttyUSB<n> and whose
-# unit end is $UNIT_PORT, and exports what Mono needs to use them. The pair ends with the script.
+# Builds the unit stand-in ($UNIT), the preload library of ptyfix.c and a windows-1252 locale (the
+# code page the program's serial bytes need), makes a pseudo-terminal pair whose program end is
+# /dev/ttyUSB<n> and whose unit end is $UNIT_PORT, and exports what Mono needs to use them. The
+# pair ends with the script.
 stubs=$(cd "$(dirname "${BASH_SOURCE[0]}")" && pwd)
 STUB_WORK=$stubs/bin
+dotnet build "$stubs/BrinezaUnit/BrinezaUnit.vbproj" -nologo -v q -clp:NoSummary
+UNIT=$stubs/BrinezaUnit/bin/Debug/net48/BrinezaUnit.exe
 mkdir -p "$STUB_WORK/locale"
 [ "$STUB_WORK/ptyfix.so" -nt "$stubs/ptyfix.c" ] || gcc -shared -fPIC -O2 -o "$STUB_WORK/ptyfix.so" "$stubs/ptyfix.c" -ldl
 if [ ! -d "$STUB_WORK/locale/en_US.windows-1252" ]; then
