@@ -58,6 +58,7 @@ Module _7Brand_ReportFunctions
         ' Six widths, one for each column of the header row; keep them in step if a column is
         ' added.
         WriteReportRTFtable(OutputStream, TableContent, {1000, 2000, 3000, 4000, 5000, 6000}, True, True)
+        OutputStream.WriteLine("}")
         ' Close flushes the StreamWriter; without it the file can be left incomplete.
         OutputStream.Close()
 

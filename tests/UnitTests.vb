@@ -225,6 +225,7 @@ Public Class UnitTests
         Assert.Contains("\qc 3\cell\pard\intbl\qc 2\cell\pard\intbl\qc 0\cell 0\cell 0\cell $9.00\cell", text)
         Assert.Contains("\qc 5\cell\pard\intbl\qc 0\cell\pard\intbl\qc 1\cell 0\cell 0\cell $6.00\cell", text)
         Assert.Contains("\qc TOTALS\cell\pard\intbl\qc 2\cell\pard\intbl\qc 1\cell 0\cell 0\cell $15.00\row", text)
+        Assert.EndsWith("}", text.TrimEnd())
         Assert.Equal(2, Run(Function() ReadSpoutPourRecord(3).PS1))
 
         Begin(Sub() window.GetToolStripMenuItem.PerformClick())
