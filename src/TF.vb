@@ -797,7 +797,7 @@ Public Class TF
             Dim strFilename As String
             ' The name combines unit name, serial number and read time, so reports from one unit
             ' sort together.
-            strFilename = DIR_Reports & "\Pour Report_" & MyReport.UnitName & "_" & MyReport.SerialNumber & "_" & MakeDateTimeFilenameAppropriate(MyReport.Time) & ".rtf"
+            strFilename = DIR_Reports & "\Pour Report_" & RemoveIllegalCharsfromFilename(MyReport.UnitName) & "_" & MyReport.SerialNumber & "_" & MakeDateTimeFilenameAppropriate(MyReport.Time) & ".rtf"
 
             'Write to the file
             WriteReportFilefromPourReport(strFilename, MyReport)

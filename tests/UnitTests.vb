@@ -208,6 +208,8 @@ Public Class UnitTests
         Dim window As TF = OpenMainWindow(lookForUnit:=True)
         Run(Sub()
                 ClearMemory()
+                window.TB_UnitName.Text = "BAR 1/2"
+                Assert.True(WriteUnitName(""))
                 window.DGV_Spouts.Item("Retail_PS1", 2).Value = 4.5D
                 window.DGV_Spouts.Item("Retail_PS2", 4).Value = 6D
             End Sub)
@@ -220,8 +222,9 @@ Public Class UnitTests
         Finish()
 
         Dim report As FileInfo = New DirectoryInfo(window.DIR_Reports).GetFiles("*.rtf").OrderBy(Function(f) f.LastWriteTime).Last()
-        Assert.StartsWith("Pour Report_" & window.TB_UnitName.Text & "_" & window.TB_SerialNumber.Text & "_", report.Name)
+        Assert.StartsWith("Pour Report_BAR 12_" & window.TB_SerialNumber.Text & "_", report.Name)
         Dim text As String = File.ReadAllText(report.FullName)
+        Assert.Contains("BAR 1/2", text)
         Assert.Contains("\qc 3\cell\pard\intbl\qc 2\cell\pard\intbl\qc 0\cell 0\cell 0\cell $9.00\cell", text)
         Assert.Contains("\qc 5\cell\pard\intbl\qc 0\cell\pard\intbl\qc 1\cell 0\cell 0\cell $6.00\cell", text)
         Assert.Contains("\qc TOTALS\cell\pard\intbl\qc 2\cell\pard\intbl\qc 1\cell 0\cell 0\cell $15.00\row", text)
