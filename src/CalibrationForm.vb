@@ -48,7 +48,7 @@ Public Class CalibrationForm
     ''' Adjusts the calibration factor based on the actual and desired pour amount.
     ''' </summary>
     Private Sub CalcButtEP_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CalcButtEP.Click
-        If APourEP.Text <> Nothing Then
+        If IsNumeric(APourEP.Text) AndAlso APourEP.Text > 0 Then
             ' The new factor is old * desired / actual, rounded to an Integer; for example, 100 *
             ' 44.4 / 40 gives 111. An over-pour lowers the factor.
             CalBoxEP.Text = CInt(CalBoxEP.Text * DPour.Text / APourEP.Text)
@@ -79,7 +79,7 @@ Public Class CalibrationForm
         If TF.SerialPort1.BytesToRead >= 2 Then
             TF.SerialPort1.Read(tempread, 0, 2) 'Read incoming info into the Read array.
             'Check the two values coming in.
-            If tempread(0) = tempread(1) And tempread(0) <= 7 Then
+            If tempread(0) = tempread(1) And tempread(0) >= 1 And tempread(0) <= 7 Then
                 CalSpout = tempread(0)
                 CalcButtEP.Enabled = True
                 LB_SpoutNumber.Text = "SPOUT: " & CalSpout

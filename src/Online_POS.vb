@@ -96,6 +96,8 @@ Public Class Online_POS
             Else
                 loops += 1
                 System.Threading.Thread.Sleep(25)
+                ' A late or partial reply is dropped, so the next query's reply is counted alone.
+                TF.SerialPort1.ReadExisting()
             End If
         Loop
         If SerialStatus = False Then
@@ -137,10 +139,10 @@ Public Class Online_POS
         If CB_POSbox.Text = "**NONE**" Then
             TF.TB_POS.Text = CB_POSbox.Text
         Else
-            ' Parity must be filled in, since only its first letter (N, O or E) is kept, matching
-            ' what POSinfo reads.
+            ' Only the first letter of parity (N, O or E) is kept, matching what POSinfo reads; an
+            ' empty parity box gives an empty field.
             TF.TB_POS.Text = CB_POSbox.Text & " " & CB_BaudBox.Text & " " & _
-            CB_ParityBox.Text.Substring(0, 1) & " " & CB_DataBitsBox.Text & " " & CB_StopBitsBox.Text
+            Strings.Left(CB_ParityBox.Text, 1) & " " & CB_DataBitsBox.Text & " " & CB_StopBitsBox.Text
         End If
 
         Me.Close()

@@ -39,7 +39,7 @@ Module RTF_Functions
         Dim header1 As String = "\trowd\trgaph10\trleft-10\trpaddl10\trpaddr10\trpaddfl3\trpaddfr3"
         ' Closes the current cell and row, then opens the next row with the same spacing.
         Dim header2 As String = "\cell\row\trowd\trgaph10\trleft-10\trpaddl10\trpaddr10\trpaddfl3\trpaddfr3"
-        Dim Footer As String = "\row\pard\par"
+        Dim Footer As String = "\cell\row\pard\par"
         Dim OutstringENTIRE As String = Nothing
         Dim TitleOffset As Integer = 0
 
@@ -56,7 +56,7 @@ Module RTF_Functions
         fileref.WriteLine(header1)
         If TableHasHeader = True Then
             TitleOffset += 1
-            Dim SplitTest As String() = Split(TabDelStringList(1), vbTab)
+            Dim SplitTest As String() = Split(TabDelStringList(TitleOffset - 1), vbTab)
             Dim OutstringHEADERFIRST As String = Widths & "\pard\intbl\qc\b\i " & SplitTest(0)
             OutstringHEADERFIRST = OutstringHEADERFIRST & "\cell\pard\intbl\qc " & SplitTest(1)
             OutstringHEADERFIRST = OutstringHEADERFIRST & "\cell\pard\intbl\qc " & SplitTest(2)
@@ -81,8 +81,8 @@ Module RTF_Functions
             For colcount As Integer = 3 To UBound(Splitstring1)
                 OutstringENTIRE = OutstringENTIRE & "\cell " & Splitstring1(colcount)
             Next
-            ' Every row but the last is followed by header2. The last gets Footer, which ends the
-            ' table.
+            ' Every row but the last is followed by header2. The last gets Footer, which closes its
+            ' cell and ends the table.
             If RowCount <> TabDelStringList.LongCount - 1 Then
                 OutstringENTIRE = OutstringENTIRE & header2
             Else

@@ -211,44 +211,45 @@ Module SerialFunctions
     End Function
 
     Friend Function SetSerialNumber(Optional ByVal COMport As String = Nothing) As String
-        ReadySerialPort(COMport)
-        ' The time is captured once, so every retry sends the same timestamp.
-        Dim now As DateTime = DateTime.Now
-        Dim flag2400 As Boolean = False
+        If ReadySerialPort(COMport) Then
+            ' The time is captured once, so every retry sends the same timestamp.
+            Dim now As DateTime = DateTime.Now
+            Dim flag2400 As Boolean = False
 
-        Dim snAttempt As Integer
+            Dim snAttempt As Integer
 
-        For snAttempt = 1 To 10
-            TF.SerialPort1.Write("@" + "E")
-            Thread.Sleep(20)
-            TF.SerialPort1.Write(Chr(now.Second))
-            Thread.Sleep(20)
-            TF.SerialPort1.Write(Chr(now.Minute))
-            Thread.Sleep(20)
-            TF.SerialPort1.Write(Chr(now.Hour))
-            Thread.Sleep(20)
-            TF.SerialPort1.Write(Chr(now.DayOfWeek))
-            Thread.Sleep(20)
-            TF.SerialPort1.Write(Chr(now.Day))
-            Thread.Sleep(20)
-            TF.SerialPort1.Write(Chr(now.Month))
-            Thread.Sleep(20)
-            ' The year is sent as one byte, the year minus 2000.
-            TF.SerialPort1.Write(Chr(now.Year - 2000))
-            Thread.Sleep(20)
-            TF.SerialPort1.Write(Chr(0))
-            Thread.Sleep(20)
-            TF.SerialPort1.Write(Chr(0))
-            Thread.Sleep(20)
-            TF.SerialPort1.Write(Chr(2))
+            For snAttempt = 1 To 10
+                TF.SerialPort1.Write("@" + "E")
+                Thread.Sleep(20)
+                TF.SerialPort1.Write(Chr(now.Second))
+                Thread.Sleep(20)
+                TF.SerialPort1.Write(Chr(now.Minute))
+                Thread.Sleep(20)
+                TF.SerialPort1.Write(Chr(now.Hour))
+                Thread.Sleep(20)
+                TF.SerialPort1.Write(Chr(now.DayOfWeek))
+                Thread.Sleep(20)
+                TF.SerialPort1.Write(Chr(now.Day))
+                Thread.Sleep(20)
+                TF.SerialPort1.Write(Chr(now.Month))
+                Thread.Sleep(20)
+                ' The year is sent as one byte, the year minus 2000.
+                TF.SerialPort1.Write(Chr(now.Year - 2000))
+                Thread.Sleep(20)
+                TF.SerialPort1.Write(Chr(0))
+                Thread.Sleep(20)
+                TF.SerialPort1.Write(Chr(0))
+                Thread.Sleep(20)
+                TF.SerialPort1.Write(Chr(2))
 
-            If SerialCheckSuccess() Then
-                ' After an acknowledgement, the serial number is read back from the unit rather
-                ' than built locally.
-                Return GetSerialNumber(COMport)
-            End If
-            Threading.Thread.Sleep(45)
-        Next
+                If SerialCheckSuccess() Then
+                    ' After an acknowledgement, the serial number is read back from the unit rather
+                    ' than built locally.
+                    Return GetSerialNumber(COMport)
+                End If
+                Threading.Thread.Sleep(45)
+            Next
+        End If
 
         MessageBox.Show("Serial Write Error. Check Cable.")
         TF.SerialError = True
@@ -295,7 +296,6 @@ Module SerialFunctions
     End Function
 
     Friend Function SetPOS(ByVal COMport As String, ByVal POSstring As String)
-        ReadySerialPort(COMport)
         Dim resultarr() As String
         'items in posstring separated by spaces:
         '  POStype baudrate parity stopbits datalen flowctrl rtrycnt newpreamble
@@ -321,62 +321,64 @@ Module SerialFunctions
         ' POSsent becomes True if either the POS command or the printer command is acknowledged. A
         ' POS type not listed leaves the code at 0.
         Dim POSsent As Boolean = False
-        Dim ll_Try As Integer
-        For ll_Try = 1 To 3
-            TF.SerialPort1.Write(">P")
-            TF.SerialPort1.Write(Chr(PP_POScode))
-            If SerialCheckSuccess() Then
-                POSsent = True
-                Exit For
-            End If
-        Next
-
-        ' Printer settings are sent only for a real POS type. A baud rate not listed leaves index
-        ' 0.
-        If resultarr(0) <> "**NONE**" Then
-            Dim PP_baudind As Byte
-            Select Case resultarr(1)
-                Case "2400"
-                    PP_baudind = 0
-                Case "4800"
-                    PP_baudind = 1
-                Case "9600"
-                    PP_baudind = 2
-                Case "14400"
-                    PP_baudind = 3
-                Case "19200"
-                    PP_baudind = 4
-                Case "28800"
-                    PP_baudind = 5
-                Case "38400"
-                    PP_baudind = 6
-                Case "57600"
-                    PP_baudind = 7
-                Case "76800"
-                    PP_baudind = 8
-                Case "115200"
-                    PP_baudind = 9
-            End Select
-            Dim PP_optbyte As Byte
-            ' The option byte starts from the stop-bit field. Parity O sets bit 6 (&H40), parity E
-            ' sets bit 7 (&H80), and the data-length field is shifted into bits 4 and up. Example:
-            ' stop 1, parity E, field 2 gives 1 Or &H80 Or &H20 = &HA1.
-            PP_optbyte = resultarr(3) '7bits1stop noflow
-            If resultarr(2) = "O" Then PP_optbyte = PP_optbyte Or &H40
-            If resultarr(2) = "E" Then PP_optbyte = PP_optbyte Or &H80
-            Dim LL_temp As Integer
-            LL_temp = CInt(resultarr(4)) << 4
-            PP_optbyte = PP_optbyte Or (CInt(resultarr(4)) << 4)
+        If ReadySerialPort(COMport) Then
+            Dim ll_Try As Integer
             For ll_Try = 1 To 3
-                ' SET PRINTER
-                TF.SerialPort1.Write(">R")
-                TF.SerialPort1.Write(Chr(PP_baudind))
-                TF.SerialPort1.Write(Chr(PP_optbyte))
+                TF.SerialPort1.Write(">P")
+                TF.SerialPort1.Write(Chr(PP_POScode))
                 If SerialCheckSuccess() Then
                     POSsent = True
                     Exit For
                 End If
             Next
+
+            ' Printer settings are sent only for a real POS type. A baud rate not listed leaves index
+            ' 0.
+            If resultarr(0) <> "**NONE**" Then
+                Dim PP_baudind As Byte
+                Select Case resultarr(1)
+                    Case "2400"
+                        PP_baudind = 0
+                    Case "4800"
+                        PP_baudind = 1
+                    Case "9600"
+                        PP_baudind = 2
+                    Case "14400"
+                        PP_baudind = 3
+                    Case "19200"
+                        PP_baudind = 4
+                    Case "28800"
+                        PP_baudind = 5
+                    Case "38400"
+                        PP_baudind = 6
+                    Case "57600"
+                        PP_baudind = 7
+                    Case "76800"
+                        PP_baudind = 8
+                    Case "115200"
+                        PP_baudind = 9
+                End Select
+                Dim PP_optbyte As Byte
+                ' The option byte starts from the stop-bit field. Parity O sets bit 6 (&H40), parity E
+                ' sets bit 7 (&H80), and the data-length field is shifted into bits 4 and up. Example:
+                ' stop 1, parity E, field 2 gives 1 Or &H80 Or &H20 = &HA1.
+                PP_optbyte = Val(resultarr(3)) '7bits1stop noflow
+                If resultarr(2) = "O" Then PP_optbyte = PP_optbyte Or &H40
+                If resultarr(2) = "E" Then PP_optbyte = PP_optbyte Or &H80
+                Dim LL_temp As Integer
+                LL_temp = CInt(Val(resultarr(4))) << 4
+                PP_optbyte = PP_optbyte Or (CInt(Val(resultarr(4))) << 4)
+                For ll_Try = 1 To 3
+                    ' SET PRINTER
+                    TF.SerialPort1.Write(">R")
+                    TF.SerialPort1.Write(Chr(PP_baudind))
+                    TF.SerialPort1.Write(Chr(PP_optbyte))
+                    If SerialCheckSuccess() Then
+                        POSsent = True
+                        Exit For
+                    End If
+                Next
+            End If
         End If
         If Not POSsent Then
             MessageBox.Show("Serial Write Error. Check Cable.")
@@ -388,63 +390,64 @@ Module SerialFunctions
     End Function
 
     Friend Function ReadPOS() As String
-        ReadySerialPort(Nothing)
         Dim dummyarray(4) As Byte
         Dim PoS As String = "FAIL"
         Dim PS_baud As String = Nothing, PS_dl As String = Nothing, PS_sb As String = Nothing, PS_rc As String = Nothing
         Dim gotPrinterStatus As Boolean = False
         Dim snAttempt As Integer = 0
         With TF.SerialPort1
-            ' The reply holds 5 bytes: POS code, baud index, data length as a character, stop
-            ' bits, retry count. Without a reply the result stays "FAIL".
-            While Not gotPrinterStatus And snAttempt < 10
-                .Write(">Q")
-                If Ser_WaitForBytes(5, 350) Then
-                    .Read(dummyarray, 0, 5)
-                    gotPrinterStatus = True
-                    Select Case (dummyarray(0))
-                        Case 0
-                            PoS = "**NONE**"
-                        Case 1
-                            PoS = "SAMSUNG-US"
-                        Case 2
-                            PoS = "INFOGENESIS"
-                        Case 4
-                            PoS = "SOFTTOUCH"
-                        Case 5
-                            PoS = "MICROS"
-                        Case 6
-                            PoS = "SCANNER"
-                    End Select
+            If ReadySerialPort(Nothing) Then
+                ' The reply holds 5 bytes: POS code, baud index, data length as a character, stop
+                ' bits, retry count. Without a reply the result stays "FAIL".
+                While Not gotPrinterStatus And snAttempt < 10
+                    .Write(">Q")
+                    If Ser_WaitForBytes(5, 350) Then
+                        .Read(dummyarray, 0, 5)
+                        gotPrinterStatus = True
+                        Select Case (dummyarray(0))
+                            Case 0
+                                PoS = "**NONE**"
+                            Case 1
+                                PoS = "SAMSUNG-US"
+                            Case 2
+                                PoS = "INFOGENESIS"
+                            Case 4
+                                PoS = "SOFTTOUCH"
+                            Case 5
+                                PoS = "MICROS"
+                            Case 6
+                                PoS = "SCANNER"
+                        End Select
 
-                    Select Case dummyarray(1)
-                        Case 0
-                            PS_baud = "2400"
-                        Case 1
-                            PS_baud = "4800"
-                        Case 2
-                            PS_baud = "9600"
-                        Case 3
-                            PS_baud = "14400"
-                        Case 4
-                            PS_baud = "19200"
-                        Case 5
-                            PS_baud = "28800"
-                        Case 6
-                            PS_baud = "38400"
-                        Case 7
-                            PS_baud = "57600"
-                        Case 8
-                            PS_baud = "76800"
-                        Case 9
-                            PS_baud = "115200"
-                    End Select
-                    PS_dl = Chr(dummyarray(2))
-                    PS_sb = CStr(dummyarray(3))
-                    PS_rc = CStr(dummyarray(4))
-                End If
-                snAttempt += 1
-            End While
+                        Select Case dummyarray(1)
+                            Case 0
+                                PS_baud = "2400"
+                            Case 1
+                                PS_baud = "4800"
+                            Case 2
+                                PS_baud = "9600"
+                            Case 3
+                                PS_baud = "14400"
+                            Case 4
+                                PS_baud = "19200"
+                            Case 5
+                                PS_baud = "28800"
+                            Case 6
+                                PS_baud = "38400"
+                            Case 7
+                                PS_baud = "57600"
+                            Case 8
+                                PS_baud = "76800"
+                            Case 9
+                                PS_baud = "115200"
+                        End Select
+                        PS_dl = Chr(dummyarray(2))
+                        PS_sb = CStr(dummyarray(3))
+                        PS_rc = CStr(dummyarray(4))
+                    End If
+                    snAttempt += 1
+                End While
+            End If
             If Not gotPrinterStatus Then
                 MessageBox.Show("Serial Read Error. Check Cable")
                 TF.SerialError = True
@@ -758,19 +761,20 @@ Module SerialFunctions
     Friend Function GetUnitName(Optional ByVal COMport As String = Nothing) As String
         'Attempt to read unit name string via serial port
         With TF.SerialPort1
-            ReadySerialPort(COMport)
-            For iAttempt = 1 To 3
-                .ReadExisting()
-                Threading.Thread.Sleep(20)
-                .Write("@" & "n")
-                For iResponse = 1 To 4
-                    ' Waits for 11 bytes, keeps the first 10 characters and trims the padding.
-                    ' Returns **NONE** after 3 unanswered requests.
-                    If Ser_WaitForBytes(11, 350) Then
-                        Return Trim(.ReadExisting().Substring(0, 10))
-                    End If
+            If ReadySerialPort(COMport) Then
+                For iAttempt = 1 To 3
+                    .ReadExisting()
+                    Threading.Thread.Sleep(20)
+                    .Write("@" & "n")
+                    For iResponse = 1 To 4
+                        ' Waits for 11 bytes, keeps the first 10 characters and trims the padding.
+                        ' Returns **NONE** after 3 unanswered requests.
+                        If Ser_WaitForBytes(11, 350) Then
+                            Return Trim(.ReadExisting().Substring(0, 10))
+                        End If
+                    Next
                 Next
-            Next
+            End If
         End With
         Return "**NONE**"
 

@@ -154,6 +154,7 @@ Partial Class TF
         'PLU_PS4
         '
         Me.PLU_PS4.HeaderText = "PS4 PLU"
+        Me.PLU_PS4.MaxInputLength = 5
         Me.PLU_PS4.Name = "PLU_PS4"
         Me.PLU_PS4.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
         Me.PLU_PS4.Width = 57

@@ -130,8 +130,8 @@ Public Class TF
 
             'Load basic settings of unit
             ToolStripStatusLabel1.Text = "READING"
-            ' Set before the first read and not cleared by the catch, so the form counts as
-            ' connected even after a failed read.
+            ' Set before the first read and cleared by the catch, so the form counts as connected
+            ' only after a read that got through.
             Online = True
             TB_UnitName.Text = GetUnitName()
             ' Each unit call is followed by a SerialError check. The first failure jumps to the
@@ -189,6 +189,7 @@ Public Class TF
         Catch ex As Exception
             MessageBox.Show("An error occured during the read. Values may be innacurate")
             ToolStripStatusLabel1.Text = "error"
+            Online = False
         End Try
 
         ToolStripProgressBar1.Value = 0
@@ -330,9 +331,10 @@ Public Class TF
         COMport = FindUnit()
         If COMport Is Nothing Then
             MessageBox.Show("No Unit Found")
-            ' Initialize clears the grid and text boxes, so values loaded from the setup file are
-            ' replaced by defaults when no unit answers.
+            ' Initialize clears the grid and text boxes, so the setup file is loaded again to keep
+            ' its prices and PLUs when no unit answers.
             Initialize()
+            LoadSetup(DefaultSetupFile)
         Else
             ReadDataFromUnit()
         End If
@@ -354,7 +356,12 @@ Public Class TF
             'Verify valid calibrations data
             If e.ColumnIndex > 5 Then
 
-                'We are editing the retail cells
+                'We are editing the retail cells, which take any number
+                If Not IsNumeric(e.FormattedValue) Then
+                    e.Cancel = True
+                    MessageBox.Show("Invalid entry, numeric input only")
+                    ErrorProvider1.SetError(DGV_Spouts, "Invalid Format")
+                End If
                 Exit Sub
 
             Else
@@ -886,7 +893,9 @@ Public Class TF
 
     Private Sub CB_TeachMode_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CB_TeachMode.CheckedChanged
 
-        ' CheckedChanged fires for changes made in code as well as for clicks.
+        ' CheckedChanged fires for changes made in code as well as for clicks. Only a connected
+        ' unit of hardware 1.21 or later takes teach mode.
+        If Not Online Or HardWareVersion < 1.21 Then Exit Sub
         WriteTeachMode(CB_TeachMode.Checked)
         If SerialError Then
             MessageBox.Show("Serial Error. Check Cable")

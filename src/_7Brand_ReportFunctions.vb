@@ -53,14 +53,17 @@ Module _7Brand_ReportFunctions
         End With
 
         OutputStream = CreateOrOverwriteTextFile(filename)
-        WriteRTFheader(OutputStream, 24)
-        WriteRTFlines(OutputStream, ReportContent)
-        ' Six widths, one for each column of the header row; keep them in step if a column is
-        ' added.
-        WriteReportRTFtable(OutputStream, TableContent, {1000, 2000, 3000, 4000, 5000, 6000}, True, True)
-        OutputStream.WriteLine("}")
-        ' Close flushes the StreamWriter; without it the file can be left incomplete.
-        OutputStream.Close()
+        Try
+            WriteRTFheader(OutputStream, 24)
+            WriteRTFlines(OutputStream, ReportContent)
+            ' Six widths, one for each column of the header row; keep them in step if a column is
+            ' added.
+            WriteReportRTFtable(OutputStream, TableContent, {1000, 2000, 3000, 4000, 5000, 6000}, True, True)
+            OutputStream.WriteLine("}")
+        Finally
+            ' Close flushes the StreamWriter; without it the file can be left incomplete or locked.
+            OutputStream.Close()
+        End Try
 
         Return True
     End Function

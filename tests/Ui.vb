@@ -127,9 +127,17 @@ End Module
 
 ''' <summary>
 ''' The unit stand-in that tests/run started: pours are typed into its console through the pipe
-''' $UNIT_POURS, and stopping its process ($UNIT_PID) unplugs the unit.
+''' $UNIT_POURS, stopping its process ($UNIT_PID) unplugs the unit, and bytes written to its end of
+''' the line ($UNIT_PORT) reach the program as if the unit sent them.
 ''' </summary>
 Friend Module Unit
+    Friend Sub Send(ByVal ParamArray bytes() As Byte)
+        Using line As New IO.FileStream(Environment.GetEnvironmentVariable("UNIT_PORT"), IO.FileMode.Open, IO.FileAccess.Write)
+            line.Write(bytes, 0, bytes.Length)
+        End Using
+        Thread.Sleep(300)
+    End Sub
+
     Friend Sub Pour(ByVal spout As Integer, ByVal size As Integer)
         Using console As New IO.StreamWriter(New IO.FileStream(Environment.GetEnvironmentVariable("UNIT_POURS"), IO.FileMode.Open, IO.FileAccess.Write))
             console.WriteLine(spout & " " & size)

@@ -8,7 +8,9 @@ Public Class UnitTests
 
     <Fact>
     Public Sub FindUnitReadsTheUnitAndWithoutOneSaysNoUnitFound()
-        Dim window As TF = OpenMainWindow(lookForUnit:=True)
+        Dim window As TF = NewMainWindow()
+        File.WriteAllLines(window.DefaultSetupFile, SetupTests.SetupLines("1111", "77", "2.25", "1.00", "0"))
+        ShowMainWindow(window, lookForUnit:=True)
         Run(Sub()
                 Assert.Equal("ONLINE", window.ToolStripStatusLabel1.Text)
                 Assert.StartsWith("/dev/ttyUSB", window.COMport)
@@ -23,9 +25,22 @@ Public Class UnitTests
         Run(Sub()
                 Assert.Equal("*NO UNIT CONNECTED*", window.TB_UnitName.Text)
                 Assert.Equal("offline", window.ToolStripStatusLabel1.Text)
+                Assert.Equal(2.25D, window.DGV_Spouts.Item("Retail_PS1", 0).Value)
             End Sub)
         Begin(Sub() window.BUTT_Cal.PerformClick())
         Assert.Equal("Must be connected to unit first. Click ""Find Unit""", Answer(DialogResult.OK))
+        Finish()
+    End Sub
+
+    <Fact>
+    Public Sub SerialCallsWithTheUnitsPortClosedReportAnError()
+        Dim window As TF = OpenMainWindow(lookForUnit:=False)
+        Assert.Equal("**NONE**", Run(Function() GetUnitName()))
+        Begin(Sub() Assert.Equal("FAIL", ReadPOS().Trim()))
+        Assert.Equal("Serial Read Error. Check Cable", Answer(DialogResult.OK))
+        Finish()
+        Begin(Sub() Assert.False(SetPOS(window.COMport, "MICROS 9600 E 7 1")))
+        Assert.Equal("Serial Write Error. Check Cable.", Answer(DialogResult.OK))
         Finish()
     End Sub
 
@@ -160,6 +175,18 @@ Public Class UnitTests
                 Assert.Equal("MICROS 9600 E 7 2", window.TB_POS.Text)
                 Assert.Equal("MICROS 9600 E 7 2", ReadPOS())
             End Sub)
+
+        ' A name typed after **NONE** blanked the serial fields.
+        Begin(Sub() window.BUTT_SetPOS.PerformClick())
+        pos = CType(Dialog(), Online_POS)
+        Run(Sub()
+                pos.CB_POSbox.SelectedItem = "**NONE**"
+                pos.CB_POSbox.Text = "ALOHA"
+                pos.BUTT_Done.PerformClick()
+            End Sub)
+        Finish()
+        Assert.Equal("ALOHA    ", Run(Function() window.TB_POS.Text))
+        Assert.Equal("**NONE**", Run(Function() ReadPOS()))
     End Sub
 
     <Fact>
@@ -172,11 +199,16 @@ Public Class UnitTests
         Begin(Sub() window.BUTT_Cal.PerformClick())
         Dim calibration As CalibrationForm = CType(Dialog(), CalibrationForm)
 
+        Send(0, 0)
+        Assert.Equal("POUR TO CALIBRATE", Run(Function() calibration.LB_SpoutNumber.Text))
         Pour(3, 1)
         WaitUntil(Function() calibration.LB_SpoutNumber.Text = "SPOUT: 3")
         Run(Sub()
                 Assert.Equal("1500", calibration.CalBoxEP.Text)
                 Assert.Equal("29.6", calibration.DPour.Text)
+                calibration.APourEP.Text = "0"
+                calibration.CalcButtEP.PerformClick()
+                Assert.Equal("1500", calibration.CalBoxEP.Text)
                 calibration.APourEP.Text = "37"
                 calibration.CalcButtEP.PerformClick()
                 Assert.Equal("1200", calibration.CalBoxEP.Text)
@@ -227,7 +259,7 @@ Public Class UnitTests
         Assert.Contains("BAR 1/2", text)
         Assert.Contains("\qc 3\cell\pard\intbl\qc 2\cell\pard\intbl\qc 0\cell 0\cell 0\cell $9.00\cell", text)
         Assert.Contains("\qc 5\cell\pard\intbl\qc 0\cell\pard\intbl\qc 1\cell 0\cell 0\cell $6.00\cell", text)
-        Assert.Contains("\qc TOTALS\cell\pard\intbl\qc 2\cell\pard\intbl\qc 1\cell 0\cell 0\cell $15.00\row", text)
+        Assert.Contains("\qc TOTALS\cell\pard\intbl\qc 2\cell\pard\intbl\qc 1\cell 0\cell 0\cell $15.00\cell\row", text)
         Assert.EndsWith("}", text.TrimEnd())
         Assert.Equal(2, Run(Function() ReadSpoutPourRecord(3).PS1))
 
@@ -235,6 +267,15 @@ Public Class UnitTests
         Answer(DialogResult.Yes)
         Finish()
         Assert.Equal(0, Run(Function() ReadSpoutPourRecord(3).PS1))
+
+        ' A table with a header row and no label line starts at its first line.
+        Dim table As String = Path.Combine(Path.GetTempPath(), "Bridalor table.rtf")
+        Using writer As New StreamWriter(table)
+            WriteReportRTFtable(writer, New List(Of String) From {"Spout #" & vbTab & "PS1" & vbTab & "PS2", "3" & vbTab & "2" & vbTab & "0"}, {1000, 2000, 3000}, False, True)
+        End Using
+        text = File.ReadAllText(table)
+        Assert.Contains("\b\i Spout #\cell", text)
+        Assert.Contains("\b0\i0 3\cell", text)
     End Sub
 
     <Fact>
@@ -261,8 +302,14 @@ Public Class UnitTests
         Dim factoryIni As String = Path.Combine(Application.StartupPath, "factory.ini")
         File.WriteAllText(factoryIni, "")
         Try
-            Dim window As TF = OpenMainWindow(lookForUnit:=True)
+            Dim window As TF = OpenMainWindow(lookForUnit:=False)
             Assert.True(Run(Function() window.SetSerialNumberToolStripMenuItem.Available))
+            Begin(Sub() window.SetSerialNumberToolStripMenuItem.PerformClick())
+            Assert.Equal("Serial Write Error. Check Cable.", Answer(DialogResult.OK))
+            Finish()
+            Assert.Equal("**NONE**", Run(Function() window.TB_SerialNumber.Text))
+
+            Run(Sub() window.BUTT_FindUnit.PerformClick())
             Run(Sub() window.SetSerialNumberToolStripMenuItem.PerformClick())
             Dim stamped As String = Run(Function() window.TB_SerialNumber.Text)
             Assert.Equal(Date.Now.Day.ToString("X2") & Date.Now.Month.ToString("X2") & (Date.Now.Year - 2000).ToString("X2") & "000002", stamped.Substring(8))
