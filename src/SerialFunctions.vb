@@ -48,7 +48,7 @@ Module SerialFunctions
         For X = 0 To UBound(ByteArray)
 
             TF.SerialPort1.Write(Chr(ByteArray(X)))
-            Threading.Thread.Sleep(20)
+            Threading.Thread.Sleep(TF.SerSendPause)
 
         Next
     End Sub
@@ -70,7 +70,7 @@ Module SerialFunctions
                 ' Stale input is discarded so the next reply is not mixed with leftover bytes.
                 If .BytesToRead > 0 Then
                     .ReadExisting()
-                    Thread.Sleep(20)
+                    Thread.Sleep(TF.SerDelay)
                 End If
             Catch
                 TF.SerialError = True
@@ -220,26 +220,26 @@ Module SerialFunctions
 
             For snAttempt = 1 To 10
                 TF.SerialPort1.Write("@" + "E")
-                Thread.Sleep(20)
+                Thread.Sleep(TF.SerSendPause)
                 TF.SerialPort1.Write(Chr(now.Second))
-                Thread.Sleep(20)
+                Thread.Sleep(TF.SerSendPause)
                 TF.SerialPort1.Write(Chr(now.Minute))
-                Thread.Sleep(20)
+                Thread.Sleep(TF.SerSendPause)
                 TF.SerialPort1.Write(Chr(now.Hour))
-                Thread.Sleep(20)
+                Thread.Sleep(TF.SerSendPause)
                 TF.SerialPort1.Write(Chr(now.DayOfWeek))
-                Thread.Sleep(20)
+                Thread.Sleep(TF.SerSendPause)
                 TF.SerialPort1.Write(Chr(now.Day))
-                Thread.Sleep(20)
+                Thread.Sleep(TF.SerSendPause)
                 TF.SerialPort1.Write(Chr(now.Month))
-                Thread.Sleep(20)
+                Thread.Sleep(TF.SerSendPause)
                 ' The year is sent as one byte, the year minus 2000.
                 TF.SerialPort1.Write(Chr(now.Year - 2000))
-                Thread.Sleep(20)
+                Thread.Sleep(TF.SerSendPause)
                 TF.SerialPort1.Write(Chr(0))
-                Thread.Sleep(20)
+                Thread.Sleep(TF.SerSendPause)
                 TF.SerialPort1.Write(Chr(0))
-                Thread.Sleep(20)
+                Thread.Sleep(TF.SerSendPause)
                 TF.SerialPort1.Write(Chr(2))
 
                 If SerialCheckSuccess() Then
@@ -269,7 +269,7 @@ Module SerialFunctions
                 ' Allows up to 3 requests, each polled 5 times at 45 ms intervals.
                 For msgattempt = 1 To 3
                     .ReadExisting()
-                    Threading.Thread.Sleep(20)
+                    Threading.Thread.Sleep(TF.SerDelay)
 
                     .Write("@" & "e")
 
@@ -466,10 +466,10 @@ Module SerialFunctions
         If ReadySerialPort() Then
             Dim normPS1 As Decimal, normPS2 As Decimal, normPS3 As Decimal, normPS4 As Decimal
             'normalize ps
-            normPS1 = (PS1 * 296)
-            normPS2 = (PS2 * 296)
-            normPS3 = (PS3 * 296)
-            normPS4 = (PS4 * 296)
+            normPS1 = (PS1 * TF.OunceCal)
+            normPS2 = (PS2 * TF.OunceCal)
+            normPS3 = (PS3 * TF.OunceCal)
+            normPS4 = (PS4 * TF.OunceCal)
             Dim sendArray(9) As Byte
             sendArray(0) = Asc("@")
             sendArray(1) = Asc("P")
@@ -513,13 +513,13 @@ Module SerialFunctions
                     gotPSstring = True
                     ' This is the reverse of the scaling in WritePStoUnit: bytes 188 and 1 give
                     ' 444, and 444 / 296 = 1.5. If no reply arrives, all four sizes stay 0.
-                    PStoReturn(0) = (dummyarray(0) + dummyarray(1) * 256) / 296
-                    PStoReturn(1) = (dummyarray(2) + dummyarray(3) * 256) / 296
-                    PStoReturn(2) = (dummyarray(4) + dummyarray(5) * 256) / 296
-                    PStoReturn(3) = (dummyarray(6) + dummyarray(7) * 256) / 296
+                    PStoReturn(0) = (dummyarray(0) + dummyarray(1) * 256) / TF.OunceCal
+                    PStoReturn(1) = (dummyarray(2) + dummyarray(3) * 256) / TF.OunceCal
+                    PStoReturn(2) = (dummyarray(4) + dummyarray(5) * 256) / TF.OunceCal
+                    PStoReturn(3) = (dummyarray(6) + dummyarray(7) * 256) / TF.OunceCal
                 Else
                     snAttempt += 1
-                    Thread.Sleep(20)
+                    Thread.Sleep(TF.SerDelay)
                 End If
             End While
             If Not gotPSstring Then
@@ -591,7 +591,7 @@ Module SerialFunctions
                     SpoutFromUnit.PLU4 = dummyarray(8) + (dummyarray(9) * 256)
                 Else
                     snAttempt += 1
-                    Thread.Sleep(20)
+                    Thread.Sleep(TF.SerDelay)
                 End If
             End While
             If Not gotPLU Then
@@ -691,7 +691,7 @@ Module SerialFunctions
 
                 Else
                     snAttempt += 1
-                    Thread.Sleep(20)
+                    Thread.Sleep(TF.SerDelay)
                 End If
 
             End While
@@ -750,7 +750,7 @@ Module SerialFunctions
                     Return (dummyarray(0) + (dummyarray(1) * 256)) / 1000
                 Else
                     snAttempt += 1
-                    Thread.Sleep(20)
+                    Thread.Sleep(TF.SerDelay)
                 End If
             End While
 
@@ -764,13 +764,13 @@ Module SerialFunctions
             If ReadySerialPort(COMport) Then
                 For iAttempt = 1 To 3
                     .ReadExisting()
-                    Threading.Thread.Sleep(20)
+                    Threading.Thread.Sleep(TF.SerDelay)
                     .Write("@" & "n")
                     For iResponse = 1 To 4
                         ' Waits for 11 bytes, keeps the first 10 characters and trims the padding.
                         ' Returns **NONE** after 3 unanswered requests.
                         If Ser_WaitForBytes(11, 350) Then
-                            Return Trim(.ReadExisting().Substring(0, 10))
+                            Return Trim(.ReadExisting().Substring(0, NameLength))
                         End If
                     Next
                 Next
@@ -789,13 +789,13 @@ Module SerialFunctions
             ReadySerialPort(COMport)
             ' The text comes from TF.TB_UnitName, not from the name argument. Short names are
             ' padded to 10 characters, and longer names are sent whole.
-            name = TF.TB_UnitName.Text.PadRight(10)
+            name = TF.TB_UnitName.Text.PadRight(NameLength)
             Dim cArray() As Char = name.ToArray()
 
             For ll_retry As Integer = 1 To 5
                 .Write("@" & "N")
                 For iChar As Integer = 0 To UBound(cArray)
-                    Threading.Thread.Sleep(20)
+                    Threading.Thread.Sleep(TF.SerSendPause)
                     .Write(cArray(iChar))
                 Next
                 ' No message box is shown here; a failure shows only in the result and in
@@ -857,7 +857,7 @@ Module SerialFunctions
                     End If
                 Else
                     SerialAttempt += 1
-                    Threading.Thread.Sleep(20)
+                    Threading.Thread.Sleep(TF.SerDelay)
                 End If
             End While
 
