@@ -41,7 +41,7 @@ Public Class Online_POS
         Loading = True
         Dim Commandlist() As String
 
-        Commandlist = POSstring.Split(CType(" ", Char))
+        Commandlist = POSstring.Split(" "c)
         ' The system name is set first because selecting it triggers SelectedIndexChanged, which
         ' loads that system's defaults. The lines below then overwrite them with the stored
         ' values.

@@ -1,5 +1,5 @@
 Module _7Brand_ReportFunctions
-    Const CTab As Char = CChar(vbTab)
+    Const CTab As Char = vbTab
     Const YES As Boolean = True
     Const NO As Boolean = False
     ''' <summary>
