@@ -53,7 +53,6 @@ Module FileFunctions
         Try
             Dim files() As String = Directory.GetFiles(SourceDirectory)
             For i As Integer = 0 To UBound(files)
-                files(i).Substring(files(i).LastIndexOf("\") + 1)
                 File.Copy(files(i), DestinationDirectory & "\" & files(i).Substring(files(i).LastIndexOf("\") + 1))
             Next
         Catch ex As Exception

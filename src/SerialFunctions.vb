@@ -116,8 +116,6 @@ Module SerialFunctions
     End Function
 
     Friend Function FindUnit() As String
-        Dim PortsFound As List(Of String) = New List(Of String)
-        Dim PfIndex As Integer = 0
         Dim CheckPort As String
         ' The first port whose ">V" reply starts with one of the two 13-character identifiers
         ' wins. Text from index 15 on is kept as the hardware version. The last port tried stays
@@ -214,7 +212,6 @@ Module SerialFunctions
         If ReadySerialPort(COMport) Then
             ' The time is captured once, so every retry sends the same timestamp.
             Dim now As DateTime = DateTime.Now
-            Dim flag2400 As Boolean = False
 
             Dim snAttempt As Integer
 
@@ -365,8 +362,6 @@ Module SerialFunctions
                 PP_optbyte = Val(resultarr(3)) '7bits1stop noflow
                 If resultarr(2) = "O" Then PP_optbyte = PP_optbyte Or &H40
                 If resultarr(2) = "E" Then PP_optbyte = PP_optbyte Or &H80
-                Dim LL_temp As Integer
-                LL_temp = CInt(Val(resultarr(4))) << 4
                 PP_optbyte = PP_optbyte Or (CInt(Val(resultarr(4))) << 4)
                 For ll_Try = 1 To 3
                     ' SET PRINTER
@@ -570,7 +565,6 @@ Module SerialFunctions
         Dim SpoutFromUnit As New objSpout
         With TF.SerialPort1
             Dim SerialStr As String = "@s" & Chr(SpoutNum)
-            Dim AddValue As String = ""
             Dim gotPLU As Boolean = False
             Dim snAttempt As Integer = 0
             Dim dummyarray(10) As Byte
@@ -606,12 +600,6 @@ Module SerialFunctions
 
     Friend Function SendCalRequest(ByVal Direction As Boolean)
         If ReadySerialPort() Then
-            Dim sendSuccess As Boolean = False
-            Dim CalBytes() As Byte
-            ReDim CalBytes(1)
-            CalBytes(0) = 0
-            CalBytes(1) = 0
-
             With TF.SerialPort1
                 For iAttempts = 1 To 4
 
@@ -668,7 +656,6 @@ Module SerialFunctions
         Dim pr As New objPourRecord
         With TF.SerialPort1
             Dim SerialStr As String = "@r" & Chr(SpoutNum)
-            Dim AddValue As String = ""
             Dim gotPR As Boolean = False
             Dim snAttempt As Integer = 0
             Dim dummyarray(7) As Byte
@@ -731,10 +718,8 @@ Module SerialFunctions
     End Function
 
     Friend Function ReadPourDelayfromUnit() As Decimal
-        Dim SpoutFromUnit As New objSpout
         With TF.SerialPort1
             Dim SerialStr As String = "@d"
-            Dim AddValue As String = ""
             Dim gotPLU As Boolean = False
             Dim snAttempt As Integer = 0
             Dim dummyarray(8) As Byte

@@ -496,7 +496,6 @@ Public Class TF
             'Do nothing
         Else
 
-            Dim i As Integer = DGV_Spouts.CurrentRow.Index
             ' The calibration dialog gets only the first pour size.
             CalibrationForm.CalibrationInfo(CDec(TB_PS1oz.Text))
             CalibrationForm.ShowDialog()
@@ -558,9 +557,6 @@ Public Class TF
         'Routine reads in the setupfile "Filename" and uploads initial values to the DGV's.
 
         DisableEvents = True
-
-        'Setup Flag to check if the setup file is corrupt:
-        Dim bolCorrupt As Boolean = False
 
         ' The grid is emptied first. Every path below refills it, either from a file or through
         ' Initialize.
