@@ -720,16 +720,16 @@ Module SerialFunctions
     Friend Function ReadPourDelayfromUnit() As Decimal
         With TF.SerialPort1
             Dim SerialStr As String = "@d"
-            Dim gotPLU As Boolean = False
+            Dim gotPourDelay As Boolean = False
             Dim snAttempt As Integer = 0
             Dim dummyarray(8) As Byte
 
-            While (Not gotPLU) And (snAttempt < 5)
+            While (Not gotPourDelay) And (snAttempt < 5)
                 ReadySerialPort()
                 .Write(SerialStr)
                 If Ser_WaitForBytes(2, 350) Then
                     .Read(dummyarray, 0, 2)
-                    gotPLU = True
+                    gotPourDelay = True
                     ' The unit reports milliseconds. A result of 0 is also what comes back after 5
                     ' failed attempts, and TF.SerialError is not set then.
                     Return (dummyarray(0) + (dummyarray(1) * 256)) / 1000
