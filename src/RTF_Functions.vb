@@ -56,12 +56,12 @@ Module RTF_Functions
         fileref.WriteLine(header1)
         If TableHasHeader = True Then
             TitleOffset += 1
-            Dim SplitTest As String() = Split(TabDelStringList(TitleOffset - 1), vbTab)
-            Dim OutstringHEADERFIRST As String = Widths & "\pard\intbl\qc\b\i " & SplitTest(0)
-            OutstringHEADERFIRST = OutstringHEADERFIRST & "\cell\pard\intbl\qc " & SplitTest(1)
-            OutstringHEADERFIRST = OutstringHEADERFIRST & "\cell\pard\intbl\qc " & SplitTest(2)
-            For coutcount As Integer = 3 To UBound(SplitTest)
-                OutstringHEADERFIRST = OutstringHEADERFIRST & "\cell " & SplitTest(coutcount)
+            Dim SplitHeader As String() = Split(TabDelStringList(TitleOffset - 1), vbTab)
+            Dim OutstringHEADERFIRST As String = Widths & "\pard\intbl\qc\b\i " & SplitHeader(0)
+            OutstringHEADERFIRST = OutstringHEADERFIRST & "\cell\pard\intbl\qc " & SplitHeader(1)
+            OutstringHEADERFIRST = OutstringHEADERFIRST & "\cell\pard\intbl\qc " & SplitHeader(2)
+            For colcount As Integer = 3 To UBound(SplitHeader)
+                OutstringHEADERFIRST = OutstringHEADERFIRST & "\cell " & SplitHeader(colcount)
             Next
             OutstringHEADERFIRST = OutstringHEADERFIRST & header2
             fileref.WriteLine(OutstringHEADERFIRST)
