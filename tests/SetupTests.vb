@@ -1,7 +1,7 @@
 Imports System.IO
 
 ''' <summary>
-''' The jobs of the form itself: start, setup files, pour-size and grid rules, Help.
+''' What the form does by itself: start, setup files, pour-size and grid rules, Help.
 ''' </summary>
 <Collection("Program")>
 Public Class SetupTests

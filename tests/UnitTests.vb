@@ -1,7 +1,7 @@
 Imports System.IO
 
 ''' <summary>
-''' The jobs that talk to the unit, against the unit stand-in that tests/run started.
+''' What talks to the unit, tested against the unit stand-in that tests/run started.
 ''' </summary>
 <Collection("Program")>
 Public Class UnitTests
