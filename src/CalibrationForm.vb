@@ -16,7 +16,7 @@ Public Class CalibrationForm
         End If
         CalcButtEP.Enabled = False
         ' Discards bytes already buffered, so the first pair the timer reads comes from a pour.
-        TF.SerialPort1.ReadExisting()
+        TopForm.SerialPort1.ReadExisting()
     End Sub
 
     Private Sub CalibrationForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -53,7 +53,7 @@ Public Class CalibrationForm
             ' 44.4 / 40 gives 111. An over-pour lowers the factor.
             CalBoxEP.Text = CInt(CalBoxEP.Text * DPour.Text / APourEP.Text)
 
-            With TF.DGV_Spouts
+            With TopForm.DGV_Spouts
                 ' Spout numbers start at 1 and grid rows start at 0. The unit is written before
                 ' the grid's Cal cell changes.
                 WriteSpouttoUnit(.Item("Spout", CalSpout - 1).Value, CInt(CalBoxEP.Text), CInt(.Item("PLU_PS1", CalSpout - 1).Value), CInt(.Item("PLU_PS2", CalSpout - 1).Value), CInt(.Item("PLU_PS3", CalSpout - 1).Value), CInt(.Item("PLU_PS4", CalSpout - 1).Value))
@@ -76,18 +76,18 @@ Public Class CalibrationForm
     ''' </summary>
     Private Sub CalibrateTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CalibrateTimer.Tick
         ' A message is a byte pair, so nothing is read until both bytes have arrived.
-        If TF.SerialPort1.BytesToRead >= 2 Then
-            TF.SerialPort1.Read(tempread, 0, 2) 'Read incoming info into the Read array.
+        If TopForm.SerialPort1.BytesToRead >= 2 Then
+            TopForm.SerialPort1.Read(tempread, 0, 2) 'Read incoming info into the Read array.
             'Check the two values coming in.
             If tempread(0) = tempread(1) And tempread(0) >= 1 And tempread(0) <= 7 Then
                 CalSpout = tempread(0)
                 CalcButtEP.Enabled = True
                 LB_SpoutNumber.Text = "SPOUT: " & CalSpout
-                With TF.DGV_Spouts
+                With TopForm.DGV_Spouts
                     CalBoxEP.Text = .Item("Cal", CalSpout - 1).Value
                 End With
             End If
-            TF.SerialPort1.ReadExisting() 'Clean out extraneous info
+            TopForm.SerialPort1.ReadExisting() 'Clean out extraneous info
         End If
     End Sub
 End Class

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Dialog for the point-of-sale link. POSinfo loads the current setting and Done writes it back to
-''' TF.TB_POS in the same space-separated form.
+''' TopForm.TB_POS in the same space-separated form.
 ''' </summary>
 Public Class Online_POS
 
@@ -71,50 +71,50 @@ Public Class Online_POS
     ''' <summary>
     ''' Sends "&gt;Q" and waits for exactly five reply bytes, retrying up to 20 times. A failed try
     ''' takes about 60 ms of sleep (35 + 25), so about 1.2 s in total. Only the first reply byte is
-    ''' kept, in TF.POStype.
+    ''' kept, in TopForm.POStype.
     ''' </summary>
     Private Function ReadPOS()
         Dim mySerialstring As String = ">Q"
-        If TF.SerialPort1.IsOpen = False Then
-            TF.SerialPort1.Open()
+        If TopForm.SerialPort1.IsOpen = False Then
+            TopForm.SerialPort1.Open()
         End If
 
         Dim SerialStatus As Boolean = False
         Dim loops As Integer = 0
         Do While SerialStatus = False And loops < 20
-            TF.SerialPort1.Write(mySerialstring)
+            TopForm.SerialPort1.Write(mySerialstring)
             System.Threading.Thread.Sleep(35)
             ' A reply of any other length counts as a miss, and the query is sent again.
-            If TF.SerialPort1.BytesToRead = 5 Then
+            If TopForm.SerialPort1.BytesToRead = 5 Then
                 SerialStatus = True
                 Dim POSbytes(4) As Byte
 
-                TF.SerialPort1.Read(POSbytes, 0, 5)
+                TopForm.SerialPort1.Read(POSbytes, 0, 5)
 
 
-                TF.POStype = POSbytes(0)
+                TopForm.POStype = POSbytes(0)
             Else
                 loops += 1
                 System.Threading.Thread.Sleep(25)
                 ' A late or partial reply is dropped, so the next query's reply is counted alone.
-                TF.SerialPort1.ReadExisting()
+                TopForm.SerialPort1.ReadExisting()
             End If
         Loop
         If SerialStatus = False Then
             MessageBox.Show("Serial Read Error. Check Cable")
-            TF.SerialError = True
+            TopForm.SerialError = True
         End If
         Return SerialStatus
     End Function
 
     ''' <summary>
     ''' Succeeds only when SerialCheckSuccess(350) passes. Otherwise it reports a write error and
-    ''' sets TF.SerialError.
+    ''' sets TopForm.SerialError.
     ''' </summary>
     Private Function SetPOS(ByVal POS As Byte, ByVal Baud As Byte, ByVal DataBits As Byte, ByVal StopBits As Byte, ByVal Parity As Byte)
         Dim SerialStatus As Boolean = False
-        If TF.SerialPort1.IsOpen = False Then
-            TF.SerialPort1.Open()
+        If TopForm.SerialPort1.IsOpen = False Then
+            TopForm.SerialPort1.Open()
         End If
 
 
@@ -123,7 +123,7 @@ Public Class Online_POS
         End If
         If SerialStatus = False Then
             MessageBox.Show("Serial Write Error. Check Cable.")
-            TF.SerialError = True
+            TopForm.SerialError = True
         End If
         Return SerialStatus
     End Function
@@ -137,11 +137,11 @@ Public Class Online_POS
 
     Private Sub BUTT_Done_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BUTT_Done.Click
         If CB_POSbox.Text = "**NONE**" Then
-            TF.TB_POS.Text = CB_POSbox.Text
+            TopForm.TB_POS.Text = CB_POSbox.Text
         Else
             ' Only the first letter of parity (N, O or E) is kept, matching what POSinfo reads; an
             ' empty parity box gives an empty field.
-            TF.TB_POS.Text = CB_POSbox.Text & " " & CB_BaudBox.Text & " " & _
+            TopForm.TB_POS.Text = CB_POSbox.Text & " " & CB_BaudBox.Text & " " & _
             Strings.Left(CB_ParityBox.Text, 1) & " " & CB_DataBitsBox.Text & " " & CB_StopBitsBox.Text
         End If
 

@@ -113,9 +113,9 @@ Public Class objPourRecord
         End Set
     End Property
     Public Sub Calculate_Retail()
-        ' Spout is used as the TF.Spouts index as is. PS1 3 at PRICE1 4.50 plus PS2 2 at PRICE2
+        ' Spout is used as the TopForm.Spouts index as is. PS1 3 at PRICE1 4.50 plus PS2 2 at PRICE2
         ' 6.00 gives 25.50.
-        With TF.Spouts(o_spout)
+        With TopForm.Spouts(o_spout)
             o_Retail = o_PS1 * .PRICE1 + o_PS2 * .PRICE2 + o_PS3 * .PRICE3 + o_PS4 * .PRICE4
         End With
     End Sub

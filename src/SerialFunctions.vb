@@ -47,16 +47,16 @@ Module SerialFunctions
     Friend Sub WriteByteArraytoSerialPort(ByVal ByteArray() As Byte)
         For X = 0 To UBound(ByteArray)
 
-            TF.SerialPort1.Write(Chr(ByteArray(X)))
-            Threading.Thread.Sleep(TF.SerSendPause)
+            TopForm.SerialPort1.Write(Chr(ByteArray(X)))
+            Threading.Thread.Sleep(TopForm.SerSendPause)
 
         Next
     End Sub
 
     Friend Function ReadySerialPort(Optional ByVal COMport As String = Nothing) As Boolean
-        TF.SerialError = False
-        If COMport Is Nothing Then COMport = TF.COMport
-        With TF.SerialPort1
+        TopForm.SerialError = False
+        If COMport Is Nothing Then COMport = TopForm.COMport
+        With TopForm.SerialPort1
 
             Try
                 ' The port is closed before PortName changes, because SerialPort does not allow
@@ -70,10 +70,10 @@ Module SerialFunctions
                 ' Stale input is discarded so the next reply is not mixed with leftover bytes.
                 If .BytesToRead > 0 Then
                     .ReadExisting()
-                    Thread.Sleep(TF.SerDelay)
+                    Thread.Sleep(TopForm.SerDelay)
                 End If
             Catch
-                TF.SerialError = True
+                TopForm.SerialError = True
                 Return False
             End Try
         End With
@@ -87,7 +87,7 @@ Module SerialFunctions
         ' are left in the buffer for the caller.
         For i = 0 To ms_timeout / 10
             Thread.Sleep(10)
-            If TF.SerialPort1.BytesToRead >= bytes Then
+            If TopForm.SerialPort1.BytesToRead >= bytes Then
                 Return True
             End If
         Next
@@ -98,19 +98,19 @@ Module SerialFunctions
         If Ser_WaitForBytes(1, WaitinMS) Then
             ' Exactly one byte is consumed. Only &H6 counts as success, and anything else is
             ' flushed before the caller retries.
-            If TF.SerialPort1.ReadByte = &H6 Then
-                TF.SerialError = False
+            If TopForm.SerialPort1.ReadByte = &H6 Then
+                TopForm.SerialError = False
                 Return True
             End If
-            If (TF.SerialPort1.BytesToRead > 0) Then
-                TF.SerialPort1.ReadExisting()
+            If (TopForm.SerialPort1.BytesToRead > 0) Then
+                TopForm.SerialPort1.ReadExisting()
                 Thread.Sleep(100)
             End If
 
         End If
-        ' On failure TF.SerialError is set, and the 50 ms pause spaces out the caller's next
+        ' On failure TopForm.SerialError is set, and the 50 ms pause spaces out the caller's next
         ' attempt.
-        TF.SerialError = True
+        TopForm.SerialError = True
         Thread.Sleep(50)
         Return False
     End Function
@@ -123,13 +123,13 @@ Module SerialFunctions
         For Each CheckPort In SerialPort.GetPortNames()
             If ReadySerialPort(CheckPort) Then
 
-                TF.SerialPort1.Write(">V")
+                TopForm.SerialPort1.Write(">V")
 
                 ' The reply must reach 19 bytes within about 250 ms before it is checked.
                 If Ser_WaitForBytes(19, 250) Then
-                    Dim receivedstr As String = TF.SerialPort1.ReadExisting()
+                    Dim receivedstr As String = TopForm.SerialPort1.ReadExisting()
                     If receivedstr.Substring(0, 13) = "7-Brand Proto" Or receivedstr.Substring(0, 13) = "7-Brand Alone" Then
-                        TF.HardWareVersion = receivedstr.Substring(15)
+                        TopForm.HardWareVersion = receivedstr.Substring(15)
                         Return CheckPort
                     End If
                 End If
@@ -144,8 +144,8 @@ Module SerialFunctions
         'Try to write a byte to EEPROM at a given address
         'Allow 10 attempts. Return True if success, else return false
         Dim SendArr() As Byte
-        If ReadySerialPort(TF.COMport) Then
-            With TF.SerialPort1
+        If ReadySerialPort(TopForm.COMport) Then
+            With TopForm.SerialPort1
 
                 ' The frame is ">", "P", address, &HFF, value. Address is a Byte, so only 0 to 255
                 ' can be reached.
@@ -167,7 +167,7 @@ Module SerialFunctions
                 Next
             End With
         End If
-        TF.SerialError = True
+        TopForm.SerialError = True
         MessageBox.Show("Serial error. Check that unit is on and cable connected")
         Return False
 
@@ -177,8 +177,8 @@ Module SerialFunctions
     Friend Function EEPROM_ReadByte(ByVal Address As Byte) As Byte
 
         Dim BufferArray() As Byte
-        If ReadySerialPort(TF.COMport) Then
-            With TF.SerialPort1
+        If ReadySerialPort(TopForm.COMport) Then
+            With TopForm.SerialPort1
 
 
                 ReDim BufferArray(3)
@@ -201,8 +201,8 @@ Module SerialFunctions
             End With
         End If
         ' After 10 unanswered reads this returns 0, the same as a stored 0, so callers must check
-        ' TF.SerialError.
-        TF.SerialError = True
+        ' TopForm.SerialError.
+        TopForm.SerialError = True
         MessageBox.Show("Serial error. Check that unit is on and cable connected")
 
         Return 0
@@ -216,28 +216,28 @@ Module SerialFunctions
             Dim snAttempt As Integer
 
             For snAttempt = 1 To 10
-                TF.SerialPort1.Write("@" + "E")
-                Thread.Sleep(TF.SerSendPause)
-                TF.SerialPort1.Write(Chr(now.Second))
-                Thread.Sleep(TF.SerSendPause)
-                TF.SerialPort1.Write(Chr(now.Minute))
-                Thread.Sleep(TF.SerSendPause)
-                TF.SerialPort1.Write(Chr(now.Hour))
-                Thread.Sleep(TF.SerSendPause)
-                TF.SerialPort1.Write(Chr(now.DayOfWeek))
-                Thread.Sleep(TF.SerSendPause)
-                TF.SerialPort1.Write(Chr(now.Day))
-                Thread.Sleep(TF.SerSendPause)
-                TF.SerialPort1.Write(Chr(now.Month))
-                Thread.Sleep(TF.SerSendPause)
+                TopForm.SerialPort1.Write("@" + "E")
+                Thread.Sleep(TopForm.SerSendPause)
+                TopForm.SerialPort1.Write(Chr(now.Second))
+                Thread.Sleep(TopForm.SerSendPause)
+                TopForm.SerialPort1.Write(Chr(now.Minute))
+                Thread.Sleep(TopForm.SerSendPause)
+                TopForm.SerialPort1.Write(Chr(now.Hour))
+                Thread.Sleep(TopForm.SerSendPause)
+                TopForm.SerialPort1.Write(Chr(now.DayOfWeek))
+                Thread.Sleep(TopForm.SerSendPause)
+                TopForm.SerialPort1.Write(Chr(now.Day))
+                Thread.Sleep(TopForm.SerSendPause)
+                TopForm.SerialPort1.Write(Chr(now.Month))
+                Thread.Sleep(TopForm.SerSendPause)
                 ' The year is sent as one byte, the year minus 2000.
-                TF.SerialPort1.Write(Chr(now.Year - 2000))
-                Thread.Sleep(TF.SerSendPause)
-                TF.SerialPort1.Write(Chr(0))
-                Thread.Sleep(TF.SerSendPause)
-                TF.SerialPort1.Write(Chr(0))
-                Thread.Sleep(TF.SerSendPause)
-                TF.SerialPort1.Write(Chr(2))
+                TopForm.SerialPort1.Write(Chr(now.Year - 2000))
+                Thread.Sleep(TopForm.SerSendPause)
+                TopForm.SerialPort1.Write(Chr(0))
+                Thread.Sleep(TopForm.SerSendPause)
+                TopForm.SerialPort1.Write(Chr(0))
+                Thread.Sleep(TopForm.SerSendPause)
+                TopForm.SerialPort1.Write(Chr(2))
 
                 If SerialCheckSuccess() Then
                     ' After an acknowledgement, the serial number is read back from the unit rather
@@ -249,7 +249,7 @@ Module SerialFunctions
         End If
 
         MessageBox.Show("Serial Write Error. Check Cable.")
-        TF.SerialError = True
+        TopForm.SerialError = True
         Return "**NONE**"
     End Function
 
@@ -260,13 +260,13 @@ Module SerialFunctions
 
         Dim shortarr() As Byte
 
-        With TF.SerialPort1
+        With TopForm.SerialPort1
             If ReadySerialPort(COMport) Then
 
                 ' Allows up to 3 requests, each polled 5 times at 45 ms intervals.
                 For msgattempt = 1 To 3
                     .ReadExisting()
-                    Threading.Thread.Sleep(TF.SerDelay)
+                    Threading.Thread.Sleep(TopForm.SerDelay)
 
                     .Write("@" & "e")
 
@@ -277,7 +277,7 @@ Module SerialFunctions
                         ' a 20-character hex string and the 11th byte is dropped. Example: bytes
                         ' 01 AB ... give "01AB...".
                         If .BytesToRead = 11 Then
-                            TF.SerialPort1.Read(snbuf, 0, 11)
+                            TopForm.SerialPort1.Read(snbuf, 0, 11)
                             ReDim shortarr(9)
                             For i = 0 To 9
                                 shortarr(i) = snbuf(i)
@@ -321,8 +321,8 @@ Module SerialFunctions
         If ReadySerialPort(COMport) Then
             Dim ll_Try As Integer
             For ll_Try = 1 To 3
-                TF.SerialPort1.Write(">P")
-                TF.SerialPort1.Write(Chr(PP_POScode))
+                TopForm.SerialPort1.Write(">P")
+                TopForm.SerialPort1.Write(Chr(PP_POScode))
                 If SerialCheckSuccess() Then
                     POSsent = True
                     Exit For
@@ -365,9 +365,9 @@ Module SerialFunctions
                 PP_optbyte = PP_optbyte Or (CInt(Val(resultarr(4))) << 4)
                 For ll_Try = 1 To 3
                     ' SET PRINTER
-                    TF.SerialPort1.Write(">R")
-                    TF.SerialPort1.Write(Chr(PP_baudind))
-                    TF.SerialPort1.Write(Chr(PP_optbyte))
+                    TopForm.SerialPort1.Write(">R")
+                    TopForm.SerialPort1.Write(Chr(PP_baudind))
+                    TopForm.SerialPort1.Write(Chr(PP_optbyte))
                     If SerialCheckSuccess() Then
                         POSsent = True
                         Exit For
@@ -377,7 +377,7 @@ Module SerialFunctions
         End If
         If Not POSsent Then
             MessageBox.Show("Serial Write Error. Check Cable.")
-            TF.SerialError = True
+            TopForm.SerialError = True
         End If
 
         Return POSsent
@@ -390,7 +390,7 @@ Module SerialFunctions
         Dim PS_baud As String = Nothing, PS_dl As String = Nothing, PS_sb As String = Nothing, PS_rc As String = Nothing
         Dim gotPrinterStatus As Boolean = False
         Dim snAttempt As Integer = 0
-        With TF.SerialPort1
+        With TopForm.SerialPort1
             If ReadySerialPort(Nothing) Then
                 ' The reply holds 5 bytes: POS code, baud index, data length as a character, stop
                 ' bits, retry count. Without a reply the result stays "FAIL".
@@ -445,7 +445,7 @@ Module SerialFunctions
             End If
             If Not gotPrinterStatus Then
                 MessageBox.Show("Serial Read Error. Check Cable")
-                TF.SerialError = True
+                TopForm.SerialError = True
             End If
         End With
         ' Printer fields are appended only for a real POS type, in the same space-separated form.
@@ -461,10 +461,10 @@ Module SerialFunctions
         If ReadySerialPort() Then
             Dim normPS1 As Decimal, normPS2 As Decimal, normPS3 As Decimal, normPS4 As Decimal
             'normalize ps
-            normPS1 = (PS1 * TF.OunceCal)
-            normPS2 = (PS2 * TF.OunceCal)
-            normPS3 = (PS3 * TF.OunceCal)
-            normPS4 = (PS4 * TF.OunceCal)
+            normPS1 = (PS1 * TopForm.OunceCal)
+            normPS2 = (PS2 * TopForm.OunceCal)
+            normPS3 = (PS3 * TopForm.OunceCal)
+            normPS4 = (PS4 * TopForm.OunceCal)
             Dim sendArray(9) As Byte
             sendArray(0) = Asc("@")
             sendArray(1) = Asc("P")
@@ -480,21 +480,21 @@ Module SerialFunctions
             sendArray(8) = Convert.ToByte(normPS4 Mod 256)
             sendArray(9) = Convert.ToInt64(normPS4) \ 256
             For iAttempt = 1 To 15
-                With TF.SerialPort1
+                With TopForm.SerialPort1
                     WriteByteArraytoSerialPort(sendArray)
                     If SerialCheckSuccess() Then Return True
                 End With
             Next
         End If
         MessageBox.Show("Serial Read Error. Check Cable")
-        TF.SerialError = True
+        TopForm.SerialError = True
         Return False
 
     End Function
 
     Friend Function ReadPSfromUnit() As Decimal()
         Dim PStoReturn(3) As Decimal
-        With TF.SerialPort1
+        With TopForm.SerialPort1
             Dim gotPSstring As Boolean = False
             Dim snAttempt As Integer = 0
             Dim dummyarray(7) As Byte
@@ -508,18 +508,18 @@ Module SerialFunctions
                     gotPSstring = True
                     ' This is the reverse of the scaling in WritePStoUnit: bytes 188 and 1 give
                     ' 444, and 444 / 296 = 1.5. If no reply arrives, all four sizes stay 0.
-                    PStoReturn(0) = (dummyarray(0) + dummyarray(1) * 256) / TF.OunceCal
-                    PStoReturn(1) = (dummyarray(2) + dummyarray(3) * 256) / TF.OunceCal
-                    PStoReturn(2) = (dummyarray(4) + dummyarray(5) * 256) / TF.OunceCal
-                    PStoReturn(3) = (dummyarray(6) + dummyarray(7) * 256) / TF.OunceCal
+                    PStoReturn(0) = (dummyarray(0) + dummyarray(1) * 256) / TopForm.OunceCal
+                    PStoReturn(1) = (dummyarray(2) + dummyarray(3) * 256) / TopForm.OunceCal
+                    PStoReturn(2) = (dummyarray(4) + dummyarray(5) * 256) / TopForm.OunceCal
+                    PStoReturn(3) = (dummyarray(6) + dummyarray(7) * 256) / TopForm.OunceCal
                 Else
                     snAttempt += 1
-                    Thread.Sleep(TF.SerDelay)
+                    Thread.Sleep(TopForm.SerDelay)
                 End If
             End While
             If Not gotPSstring Then
                 MessageBox.Show("Serial Read Error. Check Cable")
-                TF.SerialError = True
+                TopForm.SerialError = True
             End If
         End With
         Return PStoReturn
@@ -547,7 +547,7 @@ Module SerialFunctions
             sendarr(11) = PLU4 Mod 256
             sendarr(12) = PLU4 \ 256
             For iAttempt = 1 To 5
-                With TF.SerialPort1
+                With TopForm.SerialPort1
                     WriteByteArraytoSerialPort(sendarr)
 
                     If SerialCheckSuccess() Then Return True
@@ -556,14 +556,14 @@ Module SerialFunctions
 
         End If
         MessageBox.Show("Serial Read Error. Check Cable")
-        TF.SerialError = True
+        TopForm.SerialError = True
         Return False
 
     End Function
 
     Friend Function ReadSpoutfromUnit(ByVal SpoutNum As Byte)
         Dim SpoutFromUnit As New objSpout
-        With TF.SerialPort1
+        With TopForm.SerialPort1
             Dim SerialStr As String = "@s" & Chr(SpoutNum)
             Dim gotPLU As Boolean = False
             Dim snAttempt As Integer = 0
@@ -585,12 +585,12 @@ Module SerialFunctions
                     SpoutFromUnit.PLU4 = dummyarray(8) + (dummyarray(9) * 256)
                 Else
                     snAttempt += 1
-                    Thread.Sleep(TF.SerDelay)
+                    Thread.Sleep(TopForm.SerDelay)
                 End If
             End While
             If Not gotPLU Then
                 MessageBox.Show("Serial Read Error. Check Cable")
-                TF.SerialError = True
+                TopForm.SerialError = True
 
             End If
         End With
@@ -600,7 +600,7 @@ Module SerialFunctions
 
     Friend Function SendCalRequest(ByVal Direction As Boolean)
         If ReadySerialPort() Then
-            With TF.SerialPort1
+            With TopForm.SerialPort1
                 For iAttempts = 1 To 4
 
                     .Write(">a")
@@ -619,7 +619,7 @@ Module SerialFunctions
         End If
 
         ' The message includes the count of unread bytes still waiting.
-        MessageBox.Show("Serial Write Error. Check Cable." & TF.SerialPort1.BytesToRead)
+        MessageBox.Show("Serial Write Error. Check Cable." & TopForm.SerialPort1.BytesToRead)
         Return False
     End Function
 
@@ -629,7 +629,7 @@ Module SerialFunctions
     Friend Function Burp(Optional ByVal COMport As String = Nothing)
         If ReadySerialPort(COMport) Then
             For iFor = 1 To 3
-                TF.SerialPort1.Write("%P")
+                TopForm.SerialPort1.Write("%P")
                 If SerialCheckSuccess() Then Return True
 
             Next
@@ -644,7 +644,7 @@ Module SerialFunctions
     Friend Function ClearMemory(Optional ByVal COMport As String = Nothing)
         If ReadySerialPort(COMport) Then
             For iFor = 1 To 3
-                TF.SerialPort1.Write("@C")
+                TopForm.SerialPort1.Write("@C")
                 If SerialCheckSuccess() Then Return True
             Next
 
@@ -654,7 +654,7 @@ Module SerialFunctions
 
     Friend Function ReadSpoutPourRecord(ByVal SpoutNum As Byte) As objPourRecord
         Dim pr As New objPourRecord
-        With TF.SerialPort1
+        With TopForm.SerialPort1
             Dim SerialStr As String = "@r" & Chr(SpoutNum)
             Dim gotPR As Boolean = False
             Dim snAttempt As Integer = 0
@@ -678,14 +678,14 @@ Module SerialFunctions
 
                 Else
                     snAttempt += 1
-                    Thread.Sleep(TF.SerDelay)
+                    Thread.Sleep(TopForm.SerDelay)
                 End If
 
             End While
 
             If Not gotPR Then
 
-                TF.SerialError = True
+                TopForm.SerialError = True
             End If
         End With
         Return pr
@@ -705,7 +705,7 @@ Module SerialFunctions
             sendarr(3) = Convert.ToInt64(ms_pourdelay) \ 256
 
             For iAttempt = 1 To 5
-                With TF.SerialPort1
+                With TopForm.SerialPort1
                     WriteByteArraytoSerialPort(sendarr)
 
                     If SerialCheckSuccess() Then Return True
@@ -713,12 +713,12 @@ Module SerialFunctions
             Next
         End If
         MessageBox.Show("Serial Read Error. Check Cable")
-        TF.SerialError = True
+        TopForm.SerialError = True
         Return False
     End Function
 
     Friend Function ReadPourDelayfromUnit() As Decimal
-        With TF.SerialPort1
+        With TopForm.SerialPort1
             Dim SerialStr As String = "@d"
             Dim gotPourDelay As Boolean = False
             Dim snAttempt As Integer = 0
@@ -731,11 +731,11 @@ Module SerialFunctions
                     .Read(dummyarray, 0, 2)
                     gotPourDelay = True
                     ' The unit reports milliseconds. A result of 0 is also what comes back after 5
-                    ' failed attempts, and TF.SerialError is not set then.
+                    ' failed attempts, and TopForm.SerialError is not set then.
                     Return (dummyarray(0) + (dummyarray(1) * 256)) / 1000
                 Else
                     snAttempt += 1
-                    Thread.Sleep(TF.SerDelay)
+                    Thread.Sleep(TopForm.SerDelay)
                 End If
             End While
 
@@ -745,11 +745,11 @@ Module SerialFunctions
 
     Friend Function GetUnitName(Optional ByVal COMport As String = Nothing) As String
         'Attempt to read unit name string via serial port
-        With TF.SerialPort1
+        With TopForm.SerialPort1
             If ReadySerialPort(COMport) Then
                 For iAttempt = 1 To 3
                     .ReadExisting()
-                    Threading.Thread.Sleep(TF.SerDelay)
+                    Threading.Thread.Sleep(TopForm.SerDelay)
                     .Write("@" & "n")
                     For iResponse = 1 To 4
                         ' Waits for 11 bytes, keeps the first 10 characters and trims the padding.
@@ -769,22 +769,22 @@ Module SerialFunctions
         'Attempt to write unit name string over serial port
         ' {"@","N",UnitNameC1,..UnitNameC10}
         ' then wait for ack
-        With TF.SerialPort1
+        With TopForm.SerialPort1
             Dim writesuccess As Boolean = False
             ReadySerialPort(COMport)
-            ' The text comes from TF.TB_UnitName, not from the name argument. Short names are
+            ' The text comes from TopForm.TB_UnitName, not from the name argument. Short names are
             ' padded to 10 characters, and longer names are sent whole.
-            name = TF.TB_UnitName.Text.PadRight(NameLength)
+            name = TopForm.TB_UnitName.Text.PadRight(NameLength)
             Dim cArray() As Char = name.ToArray()
 
             For ll_retry As Integer = 1 To 5
                 .Write("@" & "N")
                 For iChar As Integer = 0 To UBound(cArray)
-                    Threading.Thread.Sleep(TF.SerSendPause)
+                    Threading.Thread.Sleep(TopForm.SerSendPause)
                     .Write(cArray(iChar))
                 Next
                 ' No message box is shown here; a failure shows only in the result and in
-                ' TF.SerialError.
+                ' TopForm.SerialError.
                 If SerialCheckSuccess() Then
                     writesuccess = True
                     Exit For
@@ -808,14 +808,14 @@ Module SerialFunctions
                 sendarr(2) = 0
             End If
             For iAttempt = 1 To 5
-                With TF.SerialPort1
+                With TopForm.SerialPort1
                     WriteByteArraytoSerialPort(sendarr)
                     If SerialCheckSuccess() Then Return True
                 End With
             Next
         End If
         MessageBox.Show("Serial Read Error. Check Cable")
-        TF.SerialError = True
+        TopForm.SerialError = True
         Return False
 
     End Function
@@ -825,7 +825,7 @@ Module SerialFunctions
         Dim SerialAttempt As Integer = 0
         Dim dummyarray(0) As Byte
 
-        With TF.SerialPort1
+        With TopForm.SerialPort1
             While (Not GotResponse) And (SerialAttempt < 5)
                 ReadySerialPort()
                 .Write("@t")
@@ -836,18 +836,18 @@ Module SerialFunctions
                     ' A reply of 1 checks the teach-mode box, and any other value clears it. The
                     ' box is not touched when there is no reply.
                     If dummyarray(0) = 1 Then
-                        TF.CB_TeachMode.Checked = True
+                        TopForm.CB_TeachMode.Checked = True
                     Else
-                        TF.CB_TeachMode.Checked = False
+                        TopForm.CB_TeachMode.Checked = False
                     End If
                 Else
                     SerialAttempt += 1
-                    Threading.Thread.Sleep(TF.SerDelay)
+                    Threading.Thread.Sleep(TopForm.SerDelay)
                 End If
             End While
 
             If Not GotResponse Then
-                TF.SerialError = True
+                TopForm.SerialError = True
                 Return False
             End If
             Return True

@@ -25,7 +25,7 @@ Public Class SetupTests
 
     <Fact>
     Public Sub StartShowsDefaultsAndWritesCurrentSetupWhenAbsent()
-        Dim window As TF = NewMainWindow()
+        Dim window As TopForm = NewMainWindow()
         File.Delete(window.DefaultSetupFile)
         ShowMainWindow(window, lookForUnit:=False)
 
@@ -42,7 +42,7 @@ Public Class SetupTests
 
     <Fact>
     Public Sub SaveSetupWritesTheChosenFileAndCurrentSetup()
-        Dim window As TF = OpenMainWindow(lookForUnit:=False)
+        Dim window As TopForm = OpenMainWindow(lookForUnit:=False)
         Dim chosen As String = Path.Combine(Path.GetTempPath(), "Bridalor saved setup.txt")
         File.Delete(chosen)
         Run(Sub()
@@ -63,7 +63,7 @@ Public Class SetupTests
 
     <Fact>
     Public Sub LoadSetupFillsTheFormAndACorruptFileReloadsCurrentSetup()
-        Dim window As TF = NewMainWindow()
+        Dim window As TopForm = NewMainWindow()
         File.WriteAllLines(window.DefaultSetupFile, SetupLines("1111", "77", "2.25", "0.75", "0.25"))
         ShowMainWindow(window, lookForUnit:=False)
         Assert.Equal("1111", Run(Function() CStr(window.DGV_Spouts.Item("Cal", 0).Value)))
@@ -96,7 +96,7 @@ Public Class SetupTests
 
     <Fact>
     Public Sub PourSizesTakeNumbersUpToFiveShownWithTwoDecimalsAndGoToTheUnit()
-        Dim window As TF = OpenMainWindow(lookForUnit:=True)
+        Dim window As TopForm = OpenMainWindow(lookForUnit:=True)
         For Each entry In {New With {.Text = "abc", .Message = "Invalid entry, numeric input only"},
                            New With {.Text = "5.01", .Message = "Invalid entry, maximum amount is 5.0oz"}}
             Run(Sub()
@@ -119,7 +119,7 @@ Public Class SetupTests
 
     <Fact>
     Public Sub CalAndPluCellsTakeWholeNumbersAndPriceCellsKeepDecimals()
-        Dim window As TF = OpenMainWindow(lookForUnit:=False)
+        Dim window As TopForm = OpenMainWindow(lookForUnit:=False)
         Dim grid As DataGridView = window.DGV_Spouts
         Run(Sub()
                 grid.CurrentCell = grid.Item("PLU_PS1", 0)
@@ -143,14 +143,14 @@ Public Class SetupTests
 
     <Fact>
     Public Sub InstructionsOpenTheManualBesideTheProgram()
-        Dim window As TF = OpenMainWindow(lookForUnit:=False)
+        Dim window As TopForm = OpenMainWindow(lookForUnit:=False)
         Assert.True(File.Exists(Path.Combine(Application.StartupPath, "Brineza-7 Manual.pdf")))
         Run(Sub() window.InstructionsToolStripMenuItem.PerformClick())
     End Sub
 
     <Fact>
     Public Sub AboutShowsTheSoftwareVersion()
-        Dim window As TF = OpenMainWindow(lookForUnit:=False)
+        Dim window As TopForm = OpenMainWindow(lookForUnit:=False)
         Begin(Sub() window.About7BraToolStripMenuItem.PerformClick())
         Assert.Contains("Software Version: 1.61.1", Answer(DialogResult.OK))
         Finish()

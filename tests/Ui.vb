@@ -104,21 +104,21 @@ Friend Module Ui
     End Sub
 
     ''' <summary>Opens a new main window as the program starts it, answering "Look for Brineza Unit?".</summary>
-    Friend Function OpenMainWindow(ByVal lookForUnit As Boolean) As TF
-        Dim window As TF = NewMainWindow()
+    Friend Function OpenMainWindow(ByVal lookForUnit As Boolean) As TopForm
+        Dim window As TopForm = NewMainWindow()
         ShowMainWindow(window, lookForUnit)
         Return window
     End Function
 
     ''' <summary>Makes a new main window, the default instance that the program's modules use.</summary>
-    Friend Function NewMainWindow() As TF
+    Friend Function NewMainWindow() As TopForm
         Return Run(Function()
-                       Bridalor.My.MyProject.Forms.TF = Nothing
-                       Return Bridalor.My.MyProject.Forms.TF
+                       Bridalor.My.MyProject.Forms.TopForm = Nothing
+                       Return Bridalor.My.MyProject.Forms.TopForm
                    End Function)
     End Function
 
-    Friend Sub ShowMainWindow(ByVal window As TF, ByVal lookForUnit As Boolean)
+    Friend Sub ShowMainWindow(ByVal window As TopForm, ByVal lookForUnit As Boolean)
         Begin(Sub() window.Show())
         Assert.Equal("Look for Brineza Unit?", Answer(If(lookForUnit, DialogResult.Yes, DialogResult.No)))
         Finish()
@@ -169,7 +169,7 @@ Public Class ProgramCollection
     Implements IDisposable
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Run(Sub() Bridalor.My.MyProject.Forms.TF = Nothing)
+        Run(Sub() Bridalor.My.MyProject.Forms.TopForm = Nothing)
         GC.Collect()
         GC.WaitForPendingFinalizers()
     End Sub

@@ -8,7 +8,7 @@ Public Class UnitTests
 
     <Fact>
     Public Sub FindUnitReadsTheUnitAndWithoutOneSaysNoUnitFound()
-        Dim window As TF = NewMainWindow()
+        Dim window As TopForm = NewMainWindow()
         File.WriteAllLines(window.DefaultSetupFile, SetupTests.SetupLines("1111", "77", "2.25", "1.00", "0"))
         ShowMainWindow(window, lookForUnit:=True)
         Run(Sub()
@@ -34,7 +34,7 @@ Public Class UnitTests
 
     <Fact>
     Public Sub SerialCallsWithTheUnitsPortClosedReportAnError()
-        Dim window As TF = OpenMainWindow(lookForUnit:=False)
+        Dim window As TopForm = OpenMainWindow(lookForUnit:=False)
         Assert.Equal("**NONE**", Run(Function() GetUnitName()))
         Begin(Sub() Assert.Equal("FAIL", ReadPOS().Trim()))
         Assert.Equal("Serial Read Error. Check Cable", Answer(DialogResult.OK))
@@ -46,7 +46,7 @@ Public Class UnitTests
 
     <Fact>
     Public Sub ReadFromUnitShowsWhatTheUnitHolds()
-        Dim window As TF = OpenMainWindow(lookForUnit:=True)
+        Dim window As TopForm = OpenMainWindow(lookForUnit:=True)
         Run(Sub()
                 window.CB_TeachMode.Checked = False
                 window.TB_UnitName.Text = "READ TEST"
@@ -79,7 +79,7 @@ Public Class UnitTests
 
     <Fact>
     Public Sub WriteToUnitSendsTheFormSoThatAReadShowsIt()
-        Dim window As TF = OpenMainWindow(lookForUnit:=True)
+        Dim window As TopForm = OpenMainWindow(lookForUnit:=True)
         Run(Sub()
                 Assert.True(WriteSpouttoUnit(3, 1, 1, 1, 1, 1))
                 window.TB_UnitName.Text = "WRITE TEST"
@@ -106,7 +106,7 @@ Public Class UnitTests
 
     <Fact>
     Public Sub PosSettingsSurviveTheOptionByteBothWays()
-        Dim window As TF = OpenMainWindow(lookForUnit:=True)
+        Dim window As TopForm = OpenMainWindow(lookForUnit:=True)
         For Each pos In {"SAMSUNG-US 19200 O 8 2", "**NONE**"}
             Run(Sub()
                     Assert.True(SetPOS(window.COMport, pos))
@@ -117,7 +117,7 @@ Public Class UnitTests
 
     <Fact>
     Public Sub ReadStopsAtTheFirstSerialErrorAndSaysError()
-        Dim window As TF = OpenMainWindow(lookForUnit:=True)
+        Dim window As TopForm = OpenMainWindow(lookForUnit:=True)
         Run(Sub() window.DGV_Spouts.Item("Cal", 0).Value = 1)
         Unplugged(Sub()
                       Begin(Sub() window.ReadFromUnitToolStripMenuItem.PerformClick())
@@ -134,7 +134,7 @@ Public Class UnitTests
 
     <Fact>
     Public Sub LoadSetupWhenOnlineOffersToWriteItToTheUnit()
-        Dim window As TF = OpenMainWindow(lookForUnit:=True)
+        Dim window As TopForm = OpenMainWindow(lookForUnit:=True)
         Dim chosen As String = Path.Combine(Path.GetTempPath(), "Bridalor setup for the unit.txt")
         File.WriteAllLines(chosen, SetupTests.SetupLines("1600", "77", "2.25", "1.00", "0.5"))
 
@@ -152,7 +152,7 @@ Public Class UnitTests
 
     <Fact>
     Public Sub SetPosPicksASystemAndSendsItToTheUnit()
-        Dim window As TF = OpenMainWindow(lookForUnit:=True)
+        Dim window As TopForm = OpenMainWindow(lookForUnit:=True)
         Begin(Sub() window.BUTT_SetPOS.PerformClick())
         Dim pos As Online_POS = CType(Dialog(), Online_POS)
         Run(Sub()
@@ -191,7 +191,7 @@ Public Class UnitTests
 
     <Fact>
     Public Sub CalibrateShowsThePouredSpoutAndWritesTheNewFactor()
-        Dim window As TF = OpenMainWindow(lookForUnit:=True)
+        Dim window As TopForm = OpenMainWindow(lookForUnit:=True)
         Run(Sub()
                 window.TB_PS1oz.Text = "1.00"
                 window.DGV_Spouts.Item("Cal", 2).Value = 1500
@@ -223,12 +223,12 @@ Public Class UnitTests
 
     <Fact>
     Public Sub TeachModeBoxSetsTeachModeOnTheUnit()
-        Dim window As TF = OpenMainWindow(lookForUnit:=True)
+        Dim window As TopForm = OpenMainWindow(lookForUnit:=True)
         Run(Sub()
                 window.CB_TeachMode.Checked = False
                 window.CB_TeachMode.Checked = True
             End Sub)
-        Dim again As TF = OpenMainWindow(lookForUnit:=True)
+        Dim again As TopForm = OpenMainWindow(lookForUnit:=True)
         Run(Sub()
                 Assert.True(again.CB_TeachMode.Checked)
                 again.CB_TeachMode.Checked = False
@@ -237,7 +237,7 @@ Public Class UnitTests
 
     <Fact>
     Public Sub GetReportWritesTalliesAndRetailFromTheGridPrices()
-        Dim window As TF = OpenMainWindow(lookForUnit:=True)
+        Dim window As TopForm = OpenMainWindow(lookForUnit:=True)
         Run(Sub()
                 ClearMemory()
                 window.TB_UnitName.Text = "BAR 1/2"
@@ -280,7 +280,7 @@ Public Class UnitTests
 
     <Fact>
     Public Sub ClearMemoryClearsTheTalliesOnlyWhenConfirmed()
-        Dim window As TF = OpenMainWindow(lookForUnit:=True)
+        Dim window As TopForm = OpenMainWindow(lookForUnit:=True)
         Pour(2, 4)
         Dim tally As Func(Of Integer) = Function() ReadSpoutPourRecord(2).PS4
 
@@ -297,12 +297,12 @@ Public Class UnitTests
 
     <Fact>
     Public Sub SetSerialNumberStampsTheUnitInFactoryModeOnly()
-        Dim plain As TF = OpenMainWindow(lookForUnit:=False)
+        Dim plain As TopForm = OpenMainWindow(lookForUnit:=False)
         Assert.False(Run(Function() plain.SetSerialNumberToolStripMenuItem.Available))
         Dim factoryIni As String = Path.Combine(Application.StartupPath, "factory.ini")
         File.WriteAllText(factoryIni, "")
         Try
-            Dim window As TF = OpenMainWindow(lookForUnit:=False)
+            Dim window As TopForm = OpenMainWindow(lookForUnit:=False)
             Assert.True(Run(Function() window.SetSerialNumberToolStripMenuItem.Available))
             Begin(Sub() window.SetSerialNumberToolStripMenuItem.PerformClick())
             Assert.Equal("Serial Write Error. Check Cable.", Answer(DialogResult.OK))

@@ -17,7 +17,7 @@ Namespace My
         
         <Global.System.Diagnostics.DebuggerStepThroughAttribute()>  _
         Protected Overrides Sub OnCreateMainForm()
-            Me.MainForm = Global.Bridalor.TF
+            Me.MainForm = Global.Bridalor.TopForm
         End Sub
     End Class
 End Namespace

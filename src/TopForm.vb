@@ -3,7 +3,7 @@ Imports System.IO
 Imports System.Text
 
 
-Public Class TF
+Public Class TopForm
 
     'Global variables
     Friend COMport As String
